@@ -38,4 +38,25 @@ Partial Class MainWindow
         touchIndicator.Height = 20
         touchIndicator.StylusTip = StylusTip.Ellipse
     End Sub
+
+    Private Sub Update(sender As Object, e As EventArgs)
+        paintCanvas.Strokes.Clear()
+        Dim frame = leap.Frame()
+        For Each pointable In frame.Pointables
+            Dim position = frame.InteractionBox.NormalizePoint(pointable.TipPosition)
+            tx = position.x * windowWidth
+            ty = windowHeight - position.y * windowHeight
+            touchPoint = New StylusPoint(tx, ty)
+            paintCanvas.Strokes.Add(New Stroke(New StylusPointCollection({touchPoint}), touchIndicator))
+        Next
+        If frame.Fingers.Count = 1 Then
+            x = CInt(tx)
+            y = CInt(ty)
+            SetCursorPos(x, y)
+        ElseIf frame.Fingers.Count = 2 AndAlso FingersCount = 1 Then
+            apimouse_event(MOUSEEVENTF_LEFTDOWN, 0, 0, 0, 0)
+            apimouse_event(MOUSEEVENTF_LEFTUP, 0, 0, 0, 0)
+        End If
+        FingersCount = frame.Fingers.Count
+    End Sub
 End Class
