@@ -37,7 +37,7 @@ Public Class TransitionEffectListBox
     Private Sub ListBox1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ListBox1.SelectionChanged
 
         '一旦画像を非表示するためにトランジションさせる
-        If ImageShowArea.VisualStateGroup.CurrentState IsNot Nothing AndAlso ImageShowArea.VisualStateGroup.CurrentState.Name.ToString = "SlideIn2" Then
+        If ImageShowArea.VisualStateGroup.CurrentState IsNot Nothing AndAlso ImageShowArea.VisualStateGroup.CurrentState.Name = "SlideIn2" Then
             ' Alternates between two states, because going to the current state again runs no
             ' transition.
             VisualStateManager.GoToState(ImageShowArea, "SlideIn", True)
